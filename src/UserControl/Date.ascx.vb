@@ -28,11 +28,12 @@ Public Class UserControl_Date
         If IsPostBack Then
             Chosen = Request.Form(FormName & Choose(Part + 1, "_Day", "_Month", "_Year"))
         End If
-        Dim Captions() As DataRow = Lang_Data.Select("LangID = " & LangID, "Item")
+        ' A page that sets nothing (one not signed in) gets selects with no captions.
+        Dim Captions() As DataRow = If(Lang_Data Is Nothing, New DataRow() {}, Lang_Data.Select("LangID = " & LangID, "Item"))
         Dim Html As String = "<option value="""">" & If(Captions.Length > Part, Captions(Part)("Lang"), "") & "</option>"
         For Value As Integer = Choose(Part + 1, 1, 1, Now.Year - StartYear) To Choose(Part + 1, 31, 12, Now.Year + EndYear)
             ' Mono's cultures may lack month names (th-TH has none): such a month shows its number.
-            Dim Text As String = If(Part = 1, New CultureInfo(Culture).DateTimeFormat.GetMonthName(Value), "")
+            Dim Text As String = If(Part = 1, New CultureInfo(If(Culture, "")).DateTimeFormat.GetMonthName(Value), "")
             Html &= "<option value=""" & Value & """" & If(CStr(Value) = Chosen, " selected", "") & ">" & If(Text = "", CStr(Value), Text) & "</option>"
         Next
         Return Html

@@ -377,7 +377,7 @@ Public Class Promotions_Promotion_Price_Edit
                 Exit Sub
             End If
 
-            If Not Request.QueryString("PriceGroupID") And IsNumeric(Request.QueryString("PriceGroupID")) = True Then
+            If Not Request.QueryString("PriceGroupID") Is Nothing And IsNumeric(Request.QueryString("PriceGroupID")) = True Then
                 Dim FromToDate As String = ""
                 Dim ToToDate As String = ""
                 ' The update runs only when all three From date parts are posted. The To date is

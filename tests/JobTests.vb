@@ -96,6 +96,18 @@ Public Class JobTests
         Assert.Equal("/promotion_setup.aspx", Browser.Send(Page & "?PriceGroupID=" & ID, Fields).Headers.Location.OriginalString)
         Dim Row As DataRow = Stored(Fields("txtPromoName"))
         Assert.Equal({ID, "", "1,15", "3", "7"}, {Row("PriceGroupID"), Row("WeeklyString").ToString, Row("MonthlyString"), CStr(Row("AmountType")), CStr(Row("StaffID"))})
+
+        ' A stored group ID below zero is edited the same way.
+        Using objCnn As New MySqlConnection(RuleTests.Database)
+            objCnn.Open()
+            Dim Cmd As New MySqlCommand("DELETE FROM promotionpricegroup WHERE PriceGroupID = -1; UPDATE promotionpricegroup SET PriceGroupID = -1 WHERE PriceGroupID = @ID", objCnn)
+            Cmd.Parameters.AddWithValue("@ID", ID)
+            Cmd.ExecuteNonQuery()
+        End Using
+        Browser.Send(Page & "?PriceGroupID=-1")
+        Fields("txtPromoName") = "Edited " & Guid.NewGuid().ToString()
+        Assert.Equal("/promotion_setup.aspx", Browser.Send(Page & "?PriceGroupID=-1", Fields).Headers.Location?.OriginalString)
+        Assert.Equal(-1, Stored(Fields("txtPromoName"))("PriceGroupID"))
     End Sub
 
     <Fact>

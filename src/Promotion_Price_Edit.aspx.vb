@@ -143,18 +143,14 @@ Public Class Promotions_Promotion_Price_Edit
                 End If
                 If IsDate(Promotion_Data.Rows(0).Item("PriceFromTime")) = True Then
                     ddlHourFromTime.SelectedValue = CStr(Promotion_Data.Rows(0).Item("PriceFromTime").Hour)
-                    Dim FromTimeMinute As String = ""
-
                     ' The minute list is matched by value as a colon followed by the unpadded
                     ' minute, so 9:05 selects ":5". If no item has that value, setting
                     ' SelectedValue throws.
-                    ddlMinuteFromTime.SelectedValue = FromTimeMinute & ":" & Promotion_Data.Rows(0).Item("PriceFromTime").Minute
+                    ddlMinuteFromTime.SelectedValue = ":" & Promotion_Data.Rows(0).Item("PriceFromTime").Minute
                 End If
                 If IsDate(Promotion_Data.Rows(0).Item("PriceToTime")) = True Then
                     ddlHourToTime.SelectedValue = CStr(Promotion_Data.Rows(0).Item("PriceToTime").Hour)
-                    Dim ToTimeMinute As String = ""
-
-                    ddlMinuteToTime.SelectedValue = ToTimeMinute & ":" & Promotion_Data.Rows(0).Item("PriceToTime").Minute
+                    ddlMinuteToTime.SelectedValue = ":" & Promotion_Data.Rows(0).Item("PriceToTime").Minute
                 End If
 
                 If Not IsDBNull(Promotion_Data.Rows(0).Item("Activated")) = True Then
@@ -412,7 +408,6 @@ Public Class Promotions_Promotion_Price_Edit
     ''' </summary>
     Public Sub SetLanguage()
         Try
-            Dim i As Integer = 0
             Dim Lang_Data As New List(Of pRoMiSeLanguage.Language_Data)
             Dim strXMLFile As String = "Language02.xml"
             Dim DirXMLFile As String = Request.PhysicalApplicationPath
@@ -429,9 +424,7 @@ Public Class Promotions_Promotion_Price_Edit
             For z = 0 To Lang_Data.Count - 1
                 _Label = PromotionSetup.FindControl("lb" & z)
                 Try
-                    Dim Str As String = ""
-                    Str = Lang_Data(z).Lang.ToString
-                    _Label.Text = "" & Str
+                    _Label.Text = Lang_Data(z).Lang.ToString
                 Catch ex As Exception
                 End Try
             Next

@@ -24,7 +24,7 @@
     <tr><td><asp:Label ID="lb2" runat="server" Text="To Date" /></td><td><uc:Date ID="ToDate" runat="server" /></td></tr>
     <tr><td><asp:Label ID="lb3" runat="server" Text="From Time" /></td>
       <td><asp:DropDownList ID="ddlHourFromTime" runat="server" /> : <asp:DropDownList ID="ddlMinuteFromTime" runat="server" />
-        <span id="validFormTime" runat="server" style="color:red"></span></td></tr>
+        <span id="validFromTime" runat="server" style="color:red"></span></td></tr>
     <tr><td><asp:Label ID="lb4" runat="server" Text="To Time" /></td>
       <td><asp:DropDownList ID="ddlHourToTime" runat="server" /> : <asp:DropDownList ID="ddlMinuteToTime" runat="server" />
         <span id="validToTime" runat="server" style="color:red"></span></td></tr>

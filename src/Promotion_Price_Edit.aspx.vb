@@ -20,7 +20,7 @@ Public Class Promotions_Promotion_Price_Edit
     Protected WithEvents lb3 As System.Web.UI.WebControls.Label
     Protected WithEvents ddlHourFromTime As System.Web.UI.WebControls.DropDownList
     Protected WithEvents ddlMinuteFromTime As System.Web.UI.WebControls.DropDownList
-    Protected WithEvents validFormTime As System.Web.UI.HtmlControls.HtmlGenericControl
+    Protected WithEvents validFromTime As System.Web.UI.HtmlControls.HtmlGenericControl
     Protected WithEvents lb4 As System.Web.UI.WebControls.Label
     Protected WithEvents ddlHourToTime As System.Web.UI.WebControls.DropDownList
     Protected WithEvents ddlMinuteToTime As System.Web.UI.WebControls.DropDownList
@@ -277,10 +277,10 @@ Public Class Promotions_Promotion_Price_Edit
             Dim PriceToTime As String = ""
 
             ' Messages from an earlier attempt are cleared before the time checks run again.
-            validFormTime.InnerHtml = ""
+            validFromTime.InnerHtml = ""
             validToTime.InnerHtml = ""
             If Not CheckFormatTime(ddlHourFromTime.SelectedValue, ddlMinuteFromTime.SelectedValue, PriceFromTime) Then
-                validFormTime.InnerHtml = PriceFromTime
+                validFromTime.InnerHtml = PriceFromTime
                 Exit Sub
             End If
 
@@ -361,10 +361,10 @@ Public Class Promotions_Promotion_Price_Edit
             Dim PriceFromTime As String = ""
             Dim PriceToTime As String = ""
 
-            validFormTime.InnerHtml = ""
+            validFromTime.InnerHtml = ""
             validToTime.InnerHtml = ""
             If Not CheckFormatTime(ddlHourFromTime.SelectedValue, ddlMinuteFromTime.SelectedValue, PriceFromTime) Then
-                validFormTime.InnerHtml = PriceFromTime
+                validFromTime.InnerHtml = PriceFromTime
                 Exit Sub
             End If
 
